@@ -1,0 +1,49 @@
+Namespace Classes.Logistica
+    Public Class clsCaixa
+
+        ''' <summary>
+        ''' A new box counts as one item and starts unselected.
+        ''' </summary>
+        Public Sub New()
+            Itens = 1
+            Selecionada = False
+        End Sub
+
+        Public Property Caixa As Guid
+        Public Property Cliente As String
+        Public Property ClienteNome As String
+        Public Property Localizador As String
+        Public Property Numero As Integer
+        Public Property Posicao_Logistica As clsPosicao_Logistica
+        ''' <summary>
+        ''' Entry, exit and scan dates are nullable, so an unset date stays Nothing instead of a
+        ''' default date.
+        ''' </summary>
+        Public Property Data_Entrada As Nullable(Of Date)
+        Public Property Data_Saida As Nullable(Of Date)
+        Public Property Encomenda As String
+        Public Property Fornecedor As String
+        Public Property CodClienteFinal As String
+        Public Property Cliente_Final As clsEnderecos
+        Public Property Palete As String
+        Public Property PackingList As String
+        Public Property BarCode As String
+        Public Property PedidoCliente As String
+        Public Property Observacoes As String
+        Public Property PedidoExpedicao As String
+        Public Property PedidoExpedicaoReferencia As String
+        Public Property Itens As Integer
+        ''' <summary>
+        ''' Selecionada is also overwritten whenever the owning clsLocalizadorCaixas changes its
+        ''' selection.
+        ''' </summary>
+        Public Property Selecionada As Boolean
+        Public Property CartaPorteExt As String
+        Public Property Comprimento As Decimal
+        Public Property Largura As Decimal
+        Public Property Altura As Decimal
+        Public Property Peso As Decimal
+        Public Property DataPicagem As Nullable(Of Date)
+    End Class
+
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Classes
+Public Class Opcao
+    Public Property Opcao As String
+    Public Property Descricao As String
+End Class
+End Namespace

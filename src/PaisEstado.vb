@@ -1,0 +1,7 @@
+Namespace Classes
+Public Class PaisEstado
+    Public Property Pais As String
+    Public Property Estado As String
+    Public Property Nome As String
+End Class
+End Namespace

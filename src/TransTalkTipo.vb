@@ -1,0 +1,6 @@
+Namespace Classes
+Public Class TransTalkTipo
+    Public Property Tipo As String
+    Public Property Descricao As String
+End Class
+End Namespace

@@ -1,0 +1,16 @@
+Namespace Classes
+    ''' <summary>
+    ''' Same properties as ZonasOntime, but a distinct type, so neither converts to the other
+    ''' implicitly.
+    ''' </summary>
+    Public Class ZonasSV
+        Public Property CodigoPostal As String
+        Public Property Pais As String
+        Public Property CodigoDelegacao As String
+        Public Property CodigoPostalDelegacao As String
+        Public Property CodigoZona As String
+        Public Property NomeDelegacao As String
+        Public Property CidadeDelegacao As String
+        Public Property ZonaReparto As String
+    End Class
+End Namespace

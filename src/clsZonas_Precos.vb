@@ -1,0 +1,81 @@
+Namespace Classes
+''' <summary>
+''' Price row keyed by service, zone, client, package and weight. The decimal fields default to zero
+''' when unset, so a missing price looks the same as a zero price.
+''' </summary>
+Public Class clsZonas_Precos
+    Private _Servico As String
+    Private _Zona As String
+    Private _Cliente As String
+    Private _Pacote As String
+    Private _Peso As Decimal
+    Private _Preco_E As Decimal
+    Private _Preco_R As Decimal
+
+    Public Property Servico As String
+        Get
+            Return _Servico
+        End Get
+        Set
+            _Servico = Value
+        End Set
+    End Property
+
+    Public Property Zona As String
+        Get
+            Return _Zona
+        End Get
+        Set
+            _Zona = Value
+        End Set
+    End Property
+
+    Public Property Cliente As String
+        Get
+            Return _Cliente
+        End Get
+        Set
+            _Cliente = Value
+        End Set
+    End Property
+
+    Public Property Pacote As String
+        Get
+            Return _Pacote
+        End Get
+        Set
+            _Pacote = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Peso is stored as given, with no rounding or range check.
+    ''' </summary>
+    Public Property Peso As Decimal
+        Get
+            Return _Peso
+        End Get
+        Set
+            _Peso = Value
+        End Set
+    End Property
+
+    Public Property Preco_E As Decimal
+        Get
+            Return _Preco_E
+        End Get
+        Set
+            _Preco_E = Value
+        End Set
+    End Property
+
+    Public Property Preco_R As Decimal
+        Get
+            Return _Preco_R
+        End Get
+        Set
+            _Preco_R = Value
+        End Set
+    End Property
+End Class
+End Namespace
