@@ -1,0 +1,4 @@
+Namespace Classes
+Public Class Anexo
+End Class
+End Namespace

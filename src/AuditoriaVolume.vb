@@ -1,0 +1,4 @@
+Namespace Classes
+Public Class AuditoriaVolume
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Classes
+Public Class CartaPorteAlertaFaturacao
+End Class
+End Namespace
