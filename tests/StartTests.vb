@@ -1,5 +1,8 @@
 Imports System.Reflection
 
+' Windows Forms keeps one list of open forms for the whole process: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Runs each test's forms on a thread of their own, as a program's main thread runs them.</summary>
 Public Module Ui
 
