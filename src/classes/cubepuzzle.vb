@@ -59,6 +59,7 @@ Public Class cubepuzzle
             Next
         Next
         drawmap(fill)
+        If entrybox IsNot Nothing Then entrybox.Invalidate()
         Return entrymap
 
     End Function
@@ -75,7 +76,6 @@ Public Class cubepuzzle
 
         partcells(npartnumber)(layer, y \ cellsize, x \ cellsize) = dragleft
         partentrymap()
-        If entrybox IsNot Nothing Then entrybox.Invalidate()
 
     End Sub
 
