@@ -107,7 +107,8 @@ Public Class cubepuzzle
 
     Private Sub findsolution()
 
-        Dim shapes As New List(Of List(Of Integer()()))
+        ' Each part's placements in the cube, as bits of layer * 9 + row * 3 + column.
+        Dim options As New List(Of List(Of Integer))
         Dim keys As New List(Of String)
         Dim total As Integer = 0
         For Each n In pieces
@@ -120,13 +121,24 @@ Public Class cubepuzzle
                 Next
             Next
             total += cells.Count
-            shapes.Add(rotations(cells))
-            keys.Add(shapes.Last.Select(AddressOf shapekey).Min)
+            Dim turns = rotations(cells)
+            keys.Add(turns.Select(AddressOf shapekey).Min)
+            Dim masks As New List(Of Integer)
+            For Each shape In turns
+                For dl = 0 To 2 - shape.Max(Function(v) v(0))
+                    For dr = 0 To 2 - shape.Max(Function(v) v(1))
+                        For dc = 0 To 2 - shape.Max(Function(v) v(2))
+                            masks.Add(shapemask(shape, dl * 9 + dr * 3 + dc))
+                        Next
+                    Next
+                Next
+            Next
+            options.Add(masks)
         Next
 
         If total <> 27 Then
             message = "No solution: the parts have " & total & " cells, the cube has 27."
-        ElseIf Not place(shapes, keys, New Boolean(shapes.Count - 1) {}) Then
+        ElseIf Not place(options, keys, New Boolean(options.Count - 1) {}, 0) Then
             message = "No solution: these parts can't fill the cube."
         End If
         drawmap(cube)
@@ -161,46 +173,51 @@ Public Class cubepuzzle
         Return String.Join(";", shape.Select(Function(v) String.Join(",", v)))
     End Function
 
-    ' Fills the first empty cell with each unused part in turn, in each rotation that covers it
-    ' with its first cell, and goes on until the cube is full or every way has failed.
-    Private Function place(ByVal shapes As List(Of List(Of Integer()())), ByVal keys As List(Of String), ByVal used() As Boolean) As Boolean
+    Private Function shapemask(ByVal shape As Integer()(), ByVal offset As Integer) As Integer
+        Return shape.Sum(Function(v) 1 << (v(0) * 9 + v(1) * 3 + v(2) + offset))
+    End Function
 
-        Dim target As Integer = 0
-        While target < 27 AndAlso cube(target \ 9, (target \ 3) Mod 3, target Mod 3) <> 0
-            target += 1
-        End While
-        If target = 27 Then Return True
+    ' Takes the empty cell, or the unused part, that the fewest placements are left for, tries
+    ' each of them in turn, and goes on until the cube is full or every way has failed.
+    Private Function place(ByVal options As List(Of List(Of Integer)), ByVal keys As List(Of String), ByVal used() As Boolean, ByVal filled As Integer) As Boolean
 
-        ' Parts of the same shape would only repeat each other's tries.
+        If filled = (1 << 27) - 1 Then Return True
+        Dim free As New List(Of KeyValuePair(Of Integer, Integer))
+        Dim fewest As List(Of KeyValuePair(Of Integer, Integer)) = Nothing
+        For i = 0 To options.Count - 1
+            If used(i) Then Continue For
+            Dim n As Integer = i
+            Dim own = options(i).Where(Function(m) (m And filled) = 0).Select(Function(m) New KeyValuePair(Of Integer, Integer)(n, m)).ToList
+            If fewest Is Nothing OrElse own.Count < fewest.Count Then fewest = own
+            free.AddRange(own)
+        Next
+        For cell = 0 To 26
+            Dim bit As Integer = 1 << cell
+            If (filled And bit) <> 0 Then Continue For
+            Dim covering = free.Where(Function(p) (p.Value And bit) <> 0).ToList
+            If covering.Count < fewest.Count Then fewest = covering
+        Next
+
+        ' Larger parts go first: they leave fewer gaps that nothing fills. Parts of the same shape
+        ' would only repeat each other's tries.
         Dim tried As New HashSet(Of String)
-        For i = 0 To shapes.Count - 1
-            If used(i) OrElse Not tried.Add(keys(i)) Then Continue For
-            For Each shape In shapes(i)
-                Dim dl As Integer = target \ 9 - shape(0)(0)
-                Dim dr As Integer = (target \ 3) Mod 3 - shape(0)(1)
-                Dim dc As Integer = target Mod 3 - shape(0)(2)
-                If Not shape.All(Function(v) fits(v(0) + dl, v(1) + dr, v(2) + dc)) Then Continue For
-
-                used(i) = True
-                setcells(shape, dl, dr, dc, pieces(i) + 1)
-                If place(shapes, keys, used) Then Return True
-                setcells(shape, dl, dr, dc, 0)
-                used(i) = False
-            Next
+        For Each p In fewest.OrderByDescending(Function(q) Convert.ToString(q.Value, 2).Count(Function(bit) bit = "1"c))
+            If Not tried.Add(keys(p.Key) & "@" & p.Value) Then Continue For
+            used(p.Key) = True
+            setcells(p.Value, pieces(p.Key) + 1)
+            If place(options, keys, used, filled Or p.Value) Then Return True
+            setcells(p.Value, 0)
+            used(p.Key) = False
         Next
         Return False
 
     End Function
 
-    Private Function fits(ByVal l As Integer, ByVal r As Integer, ByVal c As Integer) As Boolean
-        Return l >= 0 And l <= 2 And r >= 0 And r <= 2 And c >= 0 And c <= 2 AndAlso cube(l, r, c) = 0
-    End Function
-
-    Private Sub setcells(ByVal shape As Integer()(), ByVal dl As Integer, ByVal dr As Integer, ByVal dc As Integer, ByVal value As Integer)
+    Private Sub setcells(ByVal mask As Integer, ByVal value As Integer)
 
         SyncLock part
-            For Each v In shape
-                cube(v(0) + dl, v(1) + dr, v(2) + dc) = value
+            For cell = 0 To 26
+                If (mask And (1 << cell)) <> 0 Then cube(cell \ 9, (cell \ 3) Mod 3, cell Mod 3) = value
             Next
             drawmap(cube)
         End SyncLock
