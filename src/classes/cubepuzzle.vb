@@ -22,7 +22,7 @@ Public Class cubepuzzle
     Dim entrymap As New Bitmap(3 * gridsize + 4 * margin, gridsize + 3 * margin)
     Dim entrybox As PictureBox
     ' The part numbers entered for solving, and the part number + 1 that fills each cell of the cube.
-    Friend pieces As New List(Of Integer)
+    Dim pieces As New List(Of Integer)
     Friend cube(2, 2, 2) As Integer
     Friend message As String
     Friend search As Threading.Thread
