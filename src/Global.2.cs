@@ -100,13 +100,13 @@ namespace Classes
                         sb.Append(" WHERE " + Environment.NewLine);
                         sb.Append("     顧客コード = @顧客コード" + Environment.NewLine);
 
-                        // With a non-empty flag, the lookup is narrowed to rows for this shop's
-                        // code. With an empty flag, it matches the customer across all shops and
+                        // With a non-empty flag, the lookup is narrowed to rows for the flagged
+                        // shop's code. With an empty flag, it matches the customer across all shops and
                         // uses the first row returned.
                         if (FlagShopCode != "")
                         {
                             sb.Append(" AND 店舗コード = @店舗コード " + Environment.NewLine);
-                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), Global.g_ShopCode, 0, 0));
+                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), FlagShopCode, 0, 0));
                         }
 
                         // Only row 0 is used. If several rows come back, there is no summing and
@@ -231,7 +231,7 @@ namespace Classes
                     DataRow drS = Select顧客マスタ(dr["紹介者コード"].ToString());
                     if (drS != null)
                     {
-                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), dr["顧客名"].ToString(), 0, 0));
+                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drS["顧客名"].ToString(), 0, 0));
                     }
                     else
                     {
@@ -240,7 +240,7 @@ namespace Classes
                         DataRow drW = Select顧客マスタFromWEB(dr["紹介者コード"].ToString());
                         if (drW != null)
                         {
-                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), dr["顧客名"].ToString(), 0, 0));
+                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drW["顧客名"].ToString(), 0, 0));
                         }
                         else
                         {

@@ -350,10 +350,10 @@ namespace Classes
                 {
                     if (strStart != "" && strEnd != "")
                     {
-                        // This branch has no format string, so any leading zeros in the configured
-                        // start value are dropped. For example, a start of "00100000" gives
-                        // "100001". It returns start+1, not the start value itself.
-                        strNewCode = (double.Parse(strStart) + 1).ToString();
+                        // The result is padded to the width of the configured start value. For
+                        // example, a start of "00100000" gives "00100001". It returns start+1, not
+                        // the start value itself.
+                        strNewCode = (double.Parse(strStart) + 1).ToString(new string('0', strStart.Length));
                     }
                     else
                     {

@@ -56,13 +56,6 @@ WHERE
 				// local range.
 				Utility.SelectSQL_WEB(sb, tbWEB, lp);
 
-				// Returning here also skips the cancellation import, the update flag reset and the
-				// processing timestamp, because those run only after the booking loop.
-				if (tbWEB.Rows.Count == 0) {
-					//予約情報が無いのであれば何もしない
-					return true;
-				}
-
 				#region 予約テーブルへ登録
 				string list_crypt_key = "";
 				Cryptlight cl = new Cryptlight();
@@ -168,6 +161,8 @@ FROM
 
 
 						#region 予約登録
+						sb = new StringBuilder();
+						lp = new List<SqlParameter>();
 						sb.Append(@"
 INSERT INTO
     予約テーブル
@@ -546,7 +541,7 @@ VALUES
 
 						lp.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub", SqlDbType.VarChar), Utility.DbNullChk(tbWEB.Rows[i]["指名区分_sub"].ToString())));
 						lp.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub2", SqlDbType.VarChar), Utility.DbNullChk(tbWEB.Rows[i]["指名区分_sub2"].ToString())));
-						lp.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub3", SqlDbType.VarChar), Utility.DbNullChk(tbWEB.Rows[i]["指名区分_sub3"].ToString())));
+						lp.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub3", SqlDbType.VarChar), Utility.DbNullChk(tbWEB.Rows[i]["予約時間_sub3"].ToString())));
 						lp.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub3", SqlDbType.VarChar), Utility.DbNullChk(tbWEB.Rows[i]["技術コード_sub3"].ToString())));
 						if (tbWEB.Rows[i]["技術者コード_sub3"].ToString() == "") {
 							lp.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub3", SqlDbType.Char), Utility.DbNullChk("")));
@@ -740,7 +735,8 @@ WHERE
 				sb.Append(@"
 SELECT
 	予約コード,
-    更新日時
+    更新日時,
+    予約日
 FROM
     WEB予約削除テーブル
 WHERE

@@ -261,63 +261,66 @@ namespace Classes
                 // code unset, so GetHensuData then returns "" for every code.
                 return;
             }
-            cn.Open();
-            using (var cmd = new OleDbCommand())
+            using (cn)
             {
-                cmd.Connection = cn;
-                cmd.CommandText = "SELECT 会員番号, 顧客コード開始 FROM 管理テーブル";
-                using (var rd = cmd.ExecuteReader())
+                cn.Open();
+                using (var cmd = new OleDbCommand())
                 {
-                    // If the management table has more than one row, the loop keeps the values
-                    // from the last row read.
-                    while (rd.Read())
+                    cmd.Connection = cn;
+                    cmd.CommandText = "SELECT 会員番号, 顧客コード開始 FROM 管理テーブル";
+                    using (var rd = cmd.ExecuteReader())
                     {
-                        g_ShopCode = rd[0].ToString();
-                        g_CusCodeStart = rd[1].ToString();
+                        // If the management table has more than one row, the loop keeps the values
+                        // from the last row read.
+                        while (rd.Read())
+                        {
+                            g_ShopCode = rd[0].ToString();
+                            g_CusCodeStart = rd[1].ToString();
+                        }
                     }
                 }
-            }
-            // The length check guards the Substring call. Only codes longer than six characters
-            // whose first six are "000030" set g_TreatKind, so a code of exactly "000030" does
-            // not.
-            if (g_ShopCode.Length > 6 && g_ShopCode.Substring(0, 6) == "000030")
-            {
-                g_TreatKind = "DORRIRIA";
-            }
-            List<OleDbParameter> paramList = new List<OleDbParameter>();
-            using (var cmd = new OleDbCommand())
-            {
-                cmd.Connection = cn;
-                // OLE DB binds parameters by position rather than by name, so the order of
-                // Parameters.Add must match the order of the placeholders in the SQL.
-                paramList.Add(Utility.OleDbParameterCreate(new OleDbParameter("会員番号", OleDbType.Char), g_ShopCode));
-                cmd.Parameters.Add(paramList[0]);
-                // The rows are ordered by code, so if a code appears twice, GetHensuData returns
-                // the one read first.
-                cmd.CommandText = "SELECT コード, 変数 FROM 変数テーブル WHERE 会員番号 = @会員番号 ORDER BY コード";
-                HensuList.Clear();
-                using (var rd = cmd.ExecuteReader())
+                // The length check guards the Substring call. Only codes longer than six characters
+                // whose first six are "000030" set g_TreatKind, so a code of exactly "000030" does
+                // not.
+                if (g_ShopCode.Length > 6 && g_ShopCode.Substring(0, 6) == "000030")
                 {
-                    while (rd.Read())
+                    g_TreatKind = "DORRIRIA";
+                }
+                List<OleDbParameter> paramList = new List<OleDbParameter>();
+                using (var cmd = new OleDbCommand())
+                {
+                    cmd.Connection = cn;
+                    // OLE DB binds parameters by position rather than by name, so the order of
+                    // Parameters.Add must match the order of the placeholders in the SQL.
+                    paramList.Add(Utility.OleDbParameterCreate(new OleDbParameter("会員番号", OleDbType.Char), g_ShopCode));
+                    cmd.Parameters.Add(paramList[0]);
+                    // The rows are ordered by code, so if a code appears twice, GetHensuData returns
+                    // the one read first.
+                    cmd.CommandText = "SELECT コード, 変数 FROM 変数テーブル WHERE 会員番号 = @会員番号 ORDER BY コード";
+                    HensuList.Clear();
+                    using (var rd = cmd.ExecuteReader())
                     {
-                        hensu = new Hensu();
-                        hensu.Code = rd[0].ToString();
-                        hensu.Data = rd[1].ToString();
-                        HensuList.Add(hensu);
+                        while (rd.Read())
+                        {
+                            hensu = new Hensu();
+                            hensu.Code = rd[0].ToString();
+                            hensu.Data = rd[1].ToString();
+                            HensuList.Add(hensu);
+                        }
                     }
                 }
-            }
-            using (var cmd = new OleDbCommand())
-            {
-                cmd.Connection = cn;
-                // This is read as a separate query after the option rows. As above, the last row
-                // read wins.
-                cmd.CommandText = "SELECT ドロアcomport FROM 管理テーブル";
-                using (var rd = cmd.ExecuteReader())
+                using (var cmd = new OleDbCommand())
                 {
-                    while (rd.Read())
+                    cmd.Connection = cn;
+                    // This is read as a separate query after the option rows. As above, the last row
+                    // read wins.
+                    cmd.CommandText = "SELECT ドロアcomport FROM 管理テーブル";
+                    using (var rd = cmd.ExecuteReader())
                     {
-                        g_DPortName = rd[0].ToString();
+                        while (rd.Read())
+                        {
+                            g_DPortName = rd[0].ToString();
+                        }
                     }
                 }
             }
@@ -531,7 +534,7 @@ where
             try
             {
                 // A failure here is logged along with the SQL text, and execution continues with
-                // an empty table.
+                // an empty table, for which "" is returned.
                 Utility.SelectSQL(sb, selectData);
             }
             catch (Exception ex)
@@ -541,7 +544,7 @@ where
             }
             // The cell is looked up by the name as passed, not by the escaped form used in the
             // SQL.
-            return selectData.Rows[0][columnname].ToString();
+            return selectData.Rows.Count > 0 ? selectData.Rows[0][columnname].ToString() : "";
         }
 
     }

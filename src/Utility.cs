@@ -907,7 +907,7 @@ AND
             }
             catch (Exception ex)
             {
-
+                ErrLog(ex.ToString());
             }
 
             return false;
