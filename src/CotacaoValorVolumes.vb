@@ -36,10 +36,8 @@ Public Class CotacaoValorVolumes
             Return Me.Peso * Me.Volumes
         End Get
         Set(value As Decimal)
-            ' Volumes must be set first and be non-zero, or the division throws. Rounding to cents
-            ' means setting 10 with Volumes 3 stores 3.33 and reads back 9.99. Midpoints round to
-            ' even.
-            Me.Peso = Math.Round(value / Me.Volumes, 2)
+            ' Volumes must be set first. With Volumes 0 the total is always 0 and Peso stays as it is.
+            If Me.Volumes <> 0 Then Me.Peso = value / Me.Volumes
         End Set
     End Property
     ''' <summary>
@@ -52,8 +50,8 @@ Public Class CotacaoValorVolumes
             Return Me.PesoV * Me.Volumes
         End Get
         Set(value As Decimal)
-            ' Same rule as PesoTotal: it needs a non-zero Volumes first and may not round-trip.
-            Me.PesoV = Math.Round(value / Me.Volumes, 2)
+            ' Same rule as PesoTotal.
+            If Me.Volumes <> 0 Then Me.PesoV = value / Me.Volumes
         End Set
     End Property
     ''' <summary>

@@ -15,9 +15,8 @@ Public Class PedidoCotacaoVolume
             Return Peso * Volumes
         End Get
         Set(ByVal value As Decimal)
-            ' Set Volumes first, because zero throws DivideByZeroException. Rounding to cents
-            ' drifts: a total of 10 over 3 gives 3.33, which reads back as 9.99.
-            Peso = Math.Round(value / Volumes, 2)
+            ' Set Volumes first: with zero volumes the total is always 0 and Peso stays as it is.
+            If Volumes <> 0 Then Peso = value / Volumes
         End Set
     End Property
 

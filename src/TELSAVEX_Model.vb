@@ -88,12 +88,13 @@ Public Class clsCliente_Cartas_Porte
 
     ''' <summary>
     ''' Oldest date among the notes, using the pickup date where present and the note date
-    ''' otherwise. Never later than the current time, which is also the result for an empty list.
+    ''' otherwise. Never later than the current time, which is also the result for an empty list
+    ''' or none.
     ''' </summary>
     Public ReadOnly Property Data As DateTime
         Get
             If Cartas_Porte Is Nothing Then
-                Return ""
+                Return Now
             Else
                 Dim res As DateTime = Now
                 Cartas_Porte.ForEach(Sub(awb) If res > If(awb.Data_Recolha, awb.Data) Then res = If(awb.Data_Recolha, awb.Data))

@@ -47,7 +47,7 @@ Public Class CourierTests
         Assert.Equal(3, cliente.AWBs)
         Assert.Equal(1, cliente.Urgentes)
         cliente.Cartas_Porte = Nothing
-        Assert.Equal(0, cliente.AWBs + cliente.Urgentes)
+        Assert.Equal(0, cliente.AWBs + cliente.Urgentes + cliente.Dias)
 
         Dim localizador As New clsLocalizadorCaixas
         localizador.Caixas.AddRange({New clsCaixa, New clsCaixa With {.Selecionada = True}})
@@ -110,20 +110,23 @@ Public Class CourierTests
         Dim linha As New CotacaoValorVolumes With {.Volumes = 4, .Peso = 2.5D, .PesoV = 1.25D}
         Assert.Equal(10D, linha.PesoTotal)
         Assert.Equal(5D, linha.PesoTotalV)
-        linha.Volumes = 3
-        linha.PesoTotal = 10D
-        linha.PesoTotalV = 2D
-        Assert.Equal(3.33D, linha.Peso)
-        Assert.Equal(9.99D, linha.PesoTotal)
-        Assert.Equal(0.67D, linha.PesoV)
+        linha.Volumes = 2
+        linha.PesoTotal = 5.11D
+        linha.PesoTotalV = 2.01D
+        Assert.Equal(2.555D, linha.Peso)
+        Assert.Equal(5.11D, linha.PesoTotal)
+        Assert.Equal(1.005D, linha.PesoV)
         linha.Volumes = 0
-        Assert.Throws(Of DivideByZeroException)(Sub() linha.PesoTotal = 1D)
+        linha.PesoTotal = 1D
+        linha.PesoTotalV = 1D
+        Assert.Equal({2.555D, 1.005D}, {linha.Peso, linha.PesoV})
 
-        Dim volume As New PedidoCotacaoVolume With {.Volumes = 3, .PesoTotal = 10D}
-        Assert.Equal(3.33D, volume.Peso)
-        Assert.Equal(9.99D, volume.PesoTotal)
+        Dim volume As New PedidoCotacaoVolume With {.Volumes = 2, .PesoTotal = 5.11D}
+        Assert.Equal(2.555D, volume.Peso)
+        Assert.Equal(5.11D, volume.PesoTotal)
         volume.Volumes = 0
-        Assert.Throws(Of DivideByZeroException)(Sub() volume.PesoTotal = 1D)
+        volume.PesoTotal = volume.PesoTotal
+        Assert.Equal(2.555D, volume.Peso)
     End Sub
 
     <Fact>

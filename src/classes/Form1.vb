@@ -46,6 +46,9 @@ Public Class Form1
         Try
             ' Any failure deleting a file is swallowed so the form still closes.
             If temporyfile(0) IsNot Nothing Then System.IO.File.Delete(temporyfile(0))
+        Catch ex As Exception
+        End Try
+        Try
             If temporyfile(1) IsNot Nothing Then System.IO.File.Delete(temporyfile(1))
         Catch ex As Exception
         End Try
@@ -90,8 +93,13 @@ Public Class Form1
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
 
-        ' The .mht ending lets Process.Start open it with the associated viewer.
-        temporyfile(0) = Path.GetTempFileName & "ipz.mht"
+        ' The .mht ending lets Process.Start open it with the associated viewer. The name is made
+        ' once, and the empty file that names it is deleted.
+        If temporyfile(0) Is Nothing Then
+            temporyfile(0) = Path.GetTempFileName
+            File.Delete(temporyfile(0))
+            temporyfile(0) &= "ipz.mht"
+        End If
         My.Computer.FileSystem.WriteAllBytes(temporyfile(0), My.Resources.Impuzzables, False)
         Try
             Process.Start(temporyfile(0))
@@ -103,7 +111,11 @@ Public Class Form1
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
-        temporyfile(1) = Path.GetTempFileName & "ipz.mht"
+        If temporyfile(1) Is Nothing Then
+            temporyfile(1) = Path.GetTempFileName
+            File.Delete(temporyfile(1))
+            temporyfile(1) &= "ipz.mht"
+        End If
         My.Computer.FileSystem.WriteAllBytes(temporyfile(1), My.Resources.information, False)
         Try
             Process.Start(temporyfile(1))
