@@ -792,10 +792,11 @@ WHERE
 							// The LIKE prefix is the booking day as yyyyMMdd, taken from the web
 							// deletion row's 予約日.
 							lp4.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.VarChar), Utility.DbNullChk(DateTime.Parse(tbWEB.Rows[i]["予約日"].ToString()).ToString("yyyyMMdd") + "%")));
+							tbTENPO4 = new DataTable();
 							Utility.SelectSQL(sb4, tbTENPO4, lp4);
 
 							String 予約コード = "";
-							if (tbTENPO4.Rows.Count > 0) {
+							if (tbTENPO4.Rows.Count > 0 && tbTENPO4.Rows[0]["予約コード"].ToString() != "") {
 								// Keeps the first nine characters of the highest code and adds one
 								// to the last three. For example, a maximum of "XXXXXXXX9041"
 								// gives "XXXXXXXX9042". A last part of 999 would produce a
@@ -821,10 +822,11 @@ WHERE
 								sb4.Append(" AND RIGHT(予約コード, 4) >= 9000 ");
 							}
 							lp4.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.VarChar), Utility.DbNullChk(DateTime.Parse(tbWEB.Rows[i]["予約日"].ToString()).ToString("yyyyMMdd") + "%")));
+							tbTENPO4 = new DataTable();
 							Utility.SelectSQL(sb4, tbTENPO4, lp4);
 
 							String 予約コード2 = "";
-							if (tbTENPO4.Rows.Count > 0) {
+							if (tbTENPO4.Rows.Count > 0 && tbTENPO4.Rows[0]["予約コード"].ToString() != "") {
 								予約コード2 = tbTENPO4.Rows[0]["予約コード"].ToString().Substring(0, 9) + (int.Parse(tbTENPO4.Rows[0]["予約コード"].ToString().Substring(9, 3)) + int.Parse(1.ToString())).ToString("000");
 							}
 							else {
