@@ -124,7 +124,7 @@ Public Class clsCliente_Cartas_Porte
 
     Public ReadOnly Property Urgentes As Integer
         Get
-            If Cartas_Porte Is Nothing Then Return 0 Else Return 1
+            If Cartas_Porte Is Nothing Then Return 0 Else Return Me.Cartas_Porte.Where(Function(awb) awb.EnvioUrgente).Count
         End Get
     End Property
 

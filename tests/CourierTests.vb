@@ -40,12 +40,12 @@ Public Class CourierTests
         Dim cliente As New clsCliente_Cartas_Porte
         cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Data = Now.AddDays(2)})
         Assert.True(cliente.Data <= Now)
-        cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Data = Today.AddDays(-3), .Data_Recolha = Today.AddDays(-5)})
-        cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Data = Today.AddDays(-4)})
+        cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Data = Today.AddDays(-3), .Data_Recolha = Today.AddDays(-5), .EnvioUrgente = True})
+        cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Data = Today.AddDays(-4), .EnvioUrgente = True})
         Assert.Equal(Today.AddDays(-5), cliente.Data)
         Assert.Equal(5, cliente.Dias)
         Assert.Equal(3, cliente.AWBs)
-        Assert.Equal(1, cliente.Urgentes)
+        Assert.Equal(2, cliente.Urgentes)
         cliente.Cartas_Porte = Nothing
         Assert.Equal(0, cliente.AWBs + cliente.Urgentes + cliente.Dias)
 
