@@ -53,7 +53,8 @@ Public Class clsCliente_Cartas_Porte
 
     Private _Selecionada As Boolean
     ''' <summary>
-    ''' Same cascade as the service group: every note takes the new selection value.
+    ''' Same cascade as the service group: every note takes the new selection value. With no list,
+    ''' only the client's own flag changes.
     ''' </summary>
     Public Property Selecionada As Boolean
         Get
@@ -62,9 +63,11 @@ Public Class clsCliente_Cartas_Porte
         End Get
         Set(value As Boolean)
             _Selecionada = value
-            For Each x As clsSCartas_Porte In Me.Cartas_Porte
-                x.Selecionada = value
-            Next
+            If Me.Cartas_Porte IsNot Nothing Then
+                For Each x As clsSCartas_Porte In Me.Cartas_Porte
+                    x.Selecionada = value
+                Next
+            End If
         End Set
     End Property
     Public Property Nome As String

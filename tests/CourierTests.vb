@@ -21,6 +21,9 @@ Public Class CourierTests
         cliente.Cartas_Porte.Add(New clsSCartas_Porte With {.Selecionada = True})
         cliente.Selecionada = False
         Assert.False(cliente.Cartas_Porte(0).Selecionada)
+        cliente.Cartas_Porte = Nothing
+        cliente.Selecionada = True
+        Assert.True(cliente.Selecionada)
 
         Dim semLista As New ClienteCartasPorte With {.Selecionada = True}
         Assert.True(semLista.Selecionada)
