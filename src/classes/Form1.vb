@@ -28,8 +28,7 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
-        Dim pb As New PictureBox
-        pb = d.picbox(False)
+        Dim pb As PictureBox = d.picbox(False)
         Me.Controls.Add(pb)
         d.enter_part()
         ' A clone is shown, taken before the part counter advances and the entry map is called
@@ -63,8 +62,7 @@ Public Class Form1
         d.wide = Me.Width
         d.high = Me.Height
 
-        Dim pb As New PictureBox
-        pb = d.picbox(True)
+        Dim pb As PictureBox = d.picbox(True)
         Me.Controls.Add(pb)
         ' Only the entry picture box takes mouse drawing.
         AddHandler pb.MouseMove, AddressOf partbox_MouseMove
