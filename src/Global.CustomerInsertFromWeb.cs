@@ -204,23 +204,23 @@ namespace Classes
                 paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FelicaIdm", SqlDbType.Char), Utility.DbNullChk(dr["FelicaIdm"].ToString()), 0, 0));
                 // NullChk0 is applied to the point values and to 性別 here, not DbNullChk, so these
                 // three fields use a different empty-value rule from the text fields.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRYポイント", SqlDbType.VarChar), (object)Utility.NullChk0(dr["FAIRYポイント"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCOポイント", SqlDbType.VarChar), (object)Utility.NullChk0(dr["BLANCOポイント"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRYポイント", SqlDbType.VarChar), Utility.NullChk0(dr["FAIRYポイント"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCOポイント", SqlDbType.VarChar), Utility.NullChk0(dr["BLANCOポイント"].ToString()), 0, 0));
                 // 性別 gets an extra ToString after NullChk0, so it is bound as text. The two point
                 // values above are passed as NullChk0 returns them.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.VarChar), (object)Utility.NullChk0(dr["性別"].ToString()).ToString(), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.VarChar), Utility.NullChk0(dr["性別"].ToString()).ToString(), 0, 0));
                 // With sharing off, the new customer always starts at 0 points. Otherwise both
                 // point columns get the carried-over total, for example 350 from another shop
                 // gives 買上ポイント 350 and 累計ポイント 350.
                 if (PointFlag_Web == 0)
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), (object)0, 0, 0));
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), (object)0, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), 0, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), 0, 0, 0));
                 }
                 else
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), (object)PointSum, 0, 0));
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), (object)PointSum, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), PointSum, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), PointSum, 0, 0));
                 }
 
                 // An empty 紹介者コード skips both lookups. 紹介者 is then bound through DbNullChk(""), the

@@ -318,7 +318,7 @@ namespace Classes
         {
             // The server is read again from Global on every call. Database, user and password come
             // from the static fields above.
-            DataSource = Global.GetHensuData("00004");
+            DataSource = Global.GetHensuData(Global.H_MSDE_CODE);
             // The static connection field is replaced with a new, unconnected instance on every
             // call.
             connection = new SqlConnection();
