@@ -31,7 +31,7 @@ namespace Classes
                 objSql = new List<SqlParameter>();
                 // The LIKE pattern is today's date followed by %, so it matches only codes issued
                 // today. The sequence therefore restarts each day.
-                objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新予約コード", SqlDbType.Char), DateTime.Now.ToString("yyyyMMdd") + "%", 0, 0));
+                objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新予約コード", SqlDbType.Char), DateTime.Now.ToString("yyyyMMdd") + "%"));
 
                 StringBuilder sqlSrch = new StringBuilder();
                 sqlSrch.Append(@"
@@ -67,7 +67,7 @@ WHERE
                 //予約テーブルからデータ取得
 
                 objSql = new List<SqlParameter>();
-                objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.Char), strRsvCode, 0, 0));
+                objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.Char), strRsvCode));
 
                 dtTable = new DataTable();
                 sqlSrch = new StringBuilder();
@@ -479,182 +479,182 @@ VALUES
                     // list.
                     sqlSrch.Append(@"	@更新区分)");
 
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新予約コード", SqlDbType.Char), strWhere_W, 0, 0));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新予約コード", SqlDbType.Char), strWhere_W));
                     // The reservation code comes from the fetched row, not from strRsvCode, and it
                     // is the one value here not passed through DbNullChk.
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.Char), dtTable.Rows[0]["予約コード"].ToString(), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["顧客コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("顧客名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["顧客名"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約日"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付日"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付時間"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("来店時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["来店時間"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("開始時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["開始時間"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("終了時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["終了時間"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付者コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("新規区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["新規区分"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約区分"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["店舗コード"].ToString()), 0, 0));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約コード", SqlDbType.Char), dtTable.Rows[0]["予約コード"].ToString()));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["顧客コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("顧客名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["顧客名"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約日"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付日"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付時間"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("来店時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["来店時間"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("開始時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["開始時間"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("終了時間", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["終了時間"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("受付者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["受付者コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("新規区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["新規区分"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約区分", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約区分"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["店舗コード"].ToString())));
                     // 技術合計 and 商品合計 are the only parameters sent as VarChar. Every other column is
                     // sent as Char.
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術合計", SqlDbType.VarChar), Utility.DbNullChk(dtTable.Rows[0]["技術合計"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("商品合計", SqlDbType.VarChar), Utility.DbNullChk(dtTable.Rows[0]["商品合計"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("カナ名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["カナ名"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("電話番号", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["電話番号"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("仮売上_FLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["仮売上_FLG"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("来店動機", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["来店動機"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("お直しFLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["お直しFLG"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("メモ", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["メモ"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub5"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("コメント", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["コメント"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("キャンセル待ちFLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["キャンセル待ちFLG"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("時間チェック対象", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["時間チェック対象"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5_前"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5_後"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("グループ", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["グループ"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["紹介者コード"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["紹介者"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生年", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生年"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生月", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生月"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生日"].ToString()), 0, 0));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術合計", SqlDbType.VarChar), Utility.DbNullChk(dtTable.Rows[0]["技術合計"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("商品合計", SqlDbType.VarChar), Utility.DbNullChk(dtTable.Rows[0]["商品合計"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("カナ名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["カナ名"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("電話番号", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["電話番号"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("仮売上_FLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["仮売上_FLG"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("来店動機", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["来店動機"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("お直しFLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["お直しFLG"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("メモ", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["メモ"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub5"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("コメント", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["コメント"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("キャンセル待ちFLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["キャンセル待ちFLG"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("時間チェック対象", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["時間チェック対象"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub2_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub2_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub3_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub3_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub4_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub4_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5_前", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5_前"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub5_後", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub5_後"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("グループ", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["グループ"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["紹介者コード"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["紹介者"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生年", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生年"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生月", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生月"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("誕生日", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["誕生日"].ToString())));
                     // WEB送信日 is never copied from the reservation. It is always passed through
                     // DbNullChk with an empty string.
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("WEB送信日", SqlDbType.Char), Utility.DbNullChk(""), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠1"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠2"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠3"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠4"].ToString()), 0, 0));
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠5"].ToString()), 0, 0));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("WEB送信日", SqlDbType.Char), Utility.DbNullChk("")));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠1"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠2"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠3"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠4"].ToString())));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("枠5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["枠5"].ToString())));
                     // Here strKbn is passed as given, with no DbNullChk applied.
-                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新区分", SqlDbType.Char), strKbn, 0, 0));
+                    objSql.Add(Utility.SqlParameterCreate(new SqlParameter("更新区分", SqlDbType.Char), strKbn));
                     // SQL Server matches parameters by name, not by position. So these conditional
                     // parameters can be added after 更新区分 even though their columns come before it.
                     if (WEB予約表示日時)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("WEB予約表示日時", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["WEB予約表示日時"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("WEB予約表示日時", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["WEB予約表示日時"].ToString())));
                     }
                     if (性別ChkFlg)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["性別"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["性別"].ToString())));
                     }
                     if (ASMOBI会員登録FLGChkFlg)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("asmobi会員登録FLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["asmobi会員登録FLG"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("asmobi会員登録FLG", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["asmobi会員登録FLG"].ToString())));
                     }
                     if (男女指名ChkFlg)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名1"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名2"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名3"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名4"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名5"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名1"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名2"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名3"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名4"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("男女指名5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["男女指名5"].ToString())));
                     }
                     if (レッスンコードChkFlg)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("レッスンコード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["レッスンコード"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub6"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub7"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub8"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub9"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub9"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("レッスンコード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["レッスンコード"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub6", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub6"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub7", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub7"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub8", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub8"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約時間_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約時間_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術コード_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("技術者コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["技術者コード_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("マス目_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["マス目_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約分数_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約分数_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("椅子コード_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["椅子コード_sub9"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("指名区分_sub9", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["指名区分_sub9"].ToString())));
                     }
                     if (予約連番ChkFlg)
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術1"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術2"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術3"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術4"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術5"].ToString()), 0, 0));
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約連番", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約連番"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術1", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術1"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術2", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術2"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術3", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術3"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術4", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術4"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約施術5", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約施術5"].ToString())));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約連番", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約連番"].ToString())));
                     }
 
                     //2024.12.18 予約者ID追加
                     if (Global.GetHensuData(Global.H_YOYAKU_KIND) == "1" || Global.GetHensuData(Global.H_YOYAKU_KIND) == "3")
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約者ID"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["予約者ID"].ToString())));
                     }
 
                     //2026.01.12 反響顧客コード追加
                     if (Global.GetHensuData(Global.H_RESPONSE) == "1")
                     {
-                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("反響顧客コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["反響顧客コード"].ToString()), 0, 0));
+                        objSql.Add(Utility.SqlParameterCreate(new SqlParameter("反響顧客コード", SqlDbType.Char), Utility.DbNullChk(dtTable.Rows[0]["反響顧客コード"].ToString())));
                     }
 
                     // This one insert is the only write to the history table. Whether it succeeds

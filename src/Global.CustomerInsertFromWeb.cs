@@ -64,7 +64,7 @@ namespace Classes
                     paramList = new List<SqlParameter>();
                     // The shop code comes from the global g_ShopCode. The point carry-over is
                     // therefore always evaluated for the shop running this client.
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), Global.g_ShopCode, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), Global.g_ShopCode));
 
                     sb.Append(" SELECT " + Environment.NewLine);
                     sb.Append("     ポイント累計FLG" + Environment.NewLine);
@@ -92,7 +92,7 @@ namespace Classes
                         paramList = new List<SqlParameter>();
                         // The customer code is taken from the web row as text. It keys the
                         // cumulative point table.
-                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.VarChar), dr["顧客コード"].ToString(), 0, 0));
+                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.VarChar), dr["顧客コード"].ToString()));
                         sb.Append(" SELECT " + Environment.NewLine);
                         sb.Append("     累計ポイント" + Environment.NewLine);
                         sb.Append(" FROM " + Environment.NewLine);
@@ -106,7 +106,7 @@ namespace Classes
                         if (FlagShopCode != "")
                         {
                             sb.Append(" AND 店舗コード = @店舗コード " + Environment.NewLine);
-                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), FlagShopCode, 0, 0));
+                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("店舗コード", SqlDbType.VarChar), FlagShopCode));
                         }
 
                         // Only row 0 is used. If several rows come back, there is no summing and
@@ -135,92 +135,92 @@ namespace Classes
                 paramList = new List<SqlParameter>();
                 // 顧客コード, 顧客名 and カナ名 are passed as raw strings without DbNullChk. An empty value
                 // is stored as given instead of being converted the way the other fields are.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.VarChar), dr["顧客コード"].ToString(), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客名", SqlDbType.VarChar), dr["顧客名"].ToString(), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("カナ名", SqlDbType.VarChar), dr["カナ名"].ToString(), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客コード", SqlDbType.VarChar), dr["顧客コード"].ToString()));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客名", SqlDbType.VarChar), dr["顧客名"].ToString()));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("カナ名", SqlDbType.VarChar), dr["カナ名"].ToString()));
                 // Plain-text fields go through DbNullChk. Fields below 129 are decrypted first
                 // with the row's own 暗号コード, then passed through DbNullChk.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("初来店日", SqlDbType.VarChar), Utility.DbNullChk(dr["初来店日"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("来店動機", SqlDbType.VarChar), Utility.DbNullChk(dr["来店動機"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("会員区分", SqlDbType.VarChar), Utility.DbNullChk(dr["会員区分"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("会員期限", SqlDbType.VarChar), Utility.DbNullChk(dr["会員期限"].ToString()), 0, 0));  
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他1", SqlDbType.VarChar), Utility.DbNullChk(dr["その他1"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他2", SqlDbType.VarChar), Utility.DbNullChk(dr["その他2"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他3", SqlDbType.VarChar), Utility.DbNullChk(dr["その他3"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他4", SqlDbType.VarChar), Utility.DbNullChk(dr["その他4"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他5", SqlDbType.VarChar), Utility.DbNullChk(dr["その他5"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("最終DM発行日", SqlDbType.VarChar), Utility.DbNullChk(dr["最終DM発行日"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("DM停止", SqlDbType.VarChar), Utility.DbNullChk(dr["DM停止"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRY会員コード", SqlDbType.VarChar), Utility.DbNullChk(dr["FAIRY会員コード"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCO会員コード", SqlDbType.VarChar), Utility.DbNullChk(dr["BLANCO会員コード"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("メモ1", SqlDbType.VarChar), Utility.DbNullChk(dr["メモ1"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者コード", SqlDbType.VarChar), Utility.DbNullChk(dr["紹介者コード"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("地区コード", SqlDbType.VarChar), Utility.DbNullChk(dr["地区コード"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("職業", SqlDbType.VarChar), Utility.DbNullChk(dr["職業"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("血液型", SqlDbType.VarChar), Utility.DbNullChk(dr["血液型"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("PC送信区分", SqlDbType.VarChar), Utility.DbNullChk(dr["PC送信区分"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客区分", SqlDbType.VarChar), Utility.DbNullChk(dr["顧客区分"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客区分登録日", SqlDbType.VarChar), Utility.DbNullChk(dr["顧客区分登録日"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("初来店日", SqlDbType.VarChar), Utility.DbNullChk(dr["初来店日"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("来店動機", SqlDbType.VarChar), Utility.DbNullChk(dr["来店動機"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("会員区分", SqlDbType.VarChar), Utility.DbNullChk(dr["会員区分"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("会員期限", SqlDbType.VarChar), Utility.DbNullChk(dr["会員期限"].ToString())));  
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他1", SqlDbType.VarChar), Utility.DbNullChk(dr["その他1"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他2", SqlDbType.VarChar), Utility.DbNullChk(dr["その他2"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他3", SqlDbType.VarChar), Utility.DbNullChk(dr["その他3"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他4", SqlDbType.VarChar), Utility.DbNullChk(dr["その他4"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("その他5", SqlDbType.VarChar), Utility.DbNullChk(dr["その他5"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("最終DM発行日", SqlDbType.VarChar), Utility.DbNullChk(dr["最終DM発行日"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("DM停止", SqlDbType.VarChar), Utility.DbNullChk(dr["DM停止"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRY会員コード", SqlDbType.VarChar), Utility.DbNullChk(dr["FAIRY会員コード"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCO会員コード", SqlDbType.VarChar), Utility.DbNullChk(dr["BLANCO会員コード"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("メモ1", SqlDbType.VarChar), Utility.DbNullChk(dr["メモ1"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者コード", SqlDbType.VarChar), Utility.DbNullChk(dr["紹介者コード"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("地区コード", SqlDbType.VarChar), Utility.DbNullChk(dr["地区コード"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("職業", SqlDbType.VarChar), Utility.DbNullChk(dr["職業"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("血液型", SqlDbType.VarChar), Utility.DbNullChk(dr["血液型"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("PC送信区分", SqlDbType.VarChar), Utility.DbNullChk(dr["PC送信区分"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客区分", SqlDbType.VarChar), Utility.DbNullChk(dr["顧客区分"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("顧客区分登録日", SqlDbType.VarChar), Utility.DbNullChk(dr["顧客区分登録日"].ToString())));
                 // 回答日 and 登録日 both take the client's local date as yyyy-MM-dd text, for example
                 // 2024-03-05. They are not taken from the web row.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("回答日", SqlDbType.VarChar), DateTime.Now.ToString("yyyy-MM-dd"), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("登録日", SqlDbType.VarChar), DateTime.Now.ToString("yyyy-MM-dd"), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("回答日", SqlDbType.VarChar), DateTime.Now.ToString("yyyy-MM-dd")));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("登録日", SqlDbType.VarChar), DateTime.Now.ToString("yyyy-MM-dd")));
                 // The BEST fields are declared as Char, while the fields above use VarChar. The
                 // parameter type differs even though both are built from string text.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST会員FLG", SqlDbType.Char), Utility.DbNullChk(dr["BEST会員FLG"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST会員拒否FLG", SqlDbType.Char), Utility.DbNullChk(dr["BEST会員拒否FLG"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST顧客コード", SqlDbType.Char), Utility.DbNullChk(dr["BEST顧客コード"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST更新日時", SqlDbType.Char), Utility.DbNullChk(dr["BEST更新日時"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST会員FLG", SqlDbType.Char), Utility.DbNullChk(dr["BEST会員FLG"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST会員拒否FLG", SqlDbType.Char), Utility.DbNullChk(dr["BEST会員拒否FLG"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST顧客コード", SqlDbType.Char), Utility.DbNullChk(dr["BEST顧客コード"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BEST更新日時", SqlDbType.Char), Utility.DbNullChk(dr["BEST更新日時"].ToString())));
                 // Decryption uses the key carried in the same web row. A value encrypted with a
                 // different key cannot be read here. Any exception DeCrypt raises aborts the
                 // insert through the catch.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["電話番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("郵便番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["郵便番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所1", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所1"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所2", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所2"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所3", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所3"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAX", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["FAX"].ToString())), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["電話番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("郵便番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["郵便番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所1", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所1"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所2", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所2"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("住所3", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["住所3"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAX", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["FAX"].ToString()))));
                 // The birth year, month and day arrive as three separately encrypted parts and are
                 // stored as three separate columns.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生年", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生年"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生月", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生月"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生日", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生日"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先名", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先名"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先部署", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先部署"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先役職", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先役職"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先郵便番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先郵便番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所1", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所1"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所2", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所2"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所3", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所3"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先電話番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先FAX", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先FAX"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("PCe_mailアドレス", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["PCe_mailアドレス"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯e_mailアドレス", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯e_mailアドレス"].ToString())), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生年", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生年"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生月", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生月"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("誕生日", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["誕生日"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先名", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先名"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先部署", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先部署"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先役職", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先役職"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先郵便番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先郵便番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所1", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所1"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所2", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所2"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先住所3", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先住所3"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先電話番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("勤務先FAX", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["勤務先FAX"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("PCe_mailアドレス", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["PCe_mailアドレス"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯e_mailアドレス", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯e_mailアドレス"].ToString()))));
                 // The CTI numbers are decrypted from the same 電話番号 and 携帯番号 columns as the fields
                 // above. They always start out identical to the stored phone and mobile numbers.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("CTI電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["電話番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("CTI携帯番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯番号"].ToString())), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FelicaIdm", SqlDbType.Char), Utility.DbNullChk(dr["FelicaIdm"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("CTI電話番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["電話番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("CTI携帯番号", SqlDbType.Char), Utility.DbNullChk(cl.DeCrypt(ag_AnGoKye, dr["携帯番号"].ToString()))));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FelicaIdm", SqlDbType.Char), Utility.DbNullChk(dr["FelicaIdm"].ToString())));
                 // NullChk0 is applied to the point values and to 性別 here, not DbNullChk, so these
                 // three fields use a different empty-value rule from the text fields.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRYポイント", SqlDbType.VarChar), Utility.NullChk0(dr["FAIRYポイント"].ToString()), 0, 0));
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCOポイント", SqlDbType.VarChar), Utility.NullChk0(dr["BLANCOポイント"].ToString()), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("FAIRYポイント", SqlDbType.VarChar), Utility.NullChk0(dr["FAIRYポイント"].ToString())));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("BLANCOポイント", SqlDbType.VarChar), Utility.NullChk0(dr["BLANCOポイント"].ToString())));
                 // 性別 gets an extra ToString after NullChk0, so it is bound as text. The two point
                 // values above are passed as NullChk0 returns them.
-                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.VarChar), Utility.NullChk0(dr["性別"].ToString()).ToString(), 0, 0));
+                paramList.Add(Utility.SqlParameterCreate(new SqlParameter("性別", SqlDbType.VarChar), Utility.NullChk0(dr["性別"].ToString()).ToString()));
                 // With sharing off, the new customer always starts at 0 points. Otherwise both
                 // point columns get the carried-over total, for example 350 from another shop
                 // gives 買上ポイント 350 and 累計ポイント 350.
                 if (PointFlag_Web == 0)
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), 0, 0, 0));
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), 0, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), 0));
                 }
                 else
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), PointSum, 0, 0));
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), PointSum, 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("買上ポイント", SqlDbType.VarChar), PointSum));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("累計ポイント", SqlDbType.VarChar), PointSum));
                 }
 
                 // An empty 紹介者コード skips both lookups. 紹介者 is then bound through DbNullChk(""), the
@@ -231,7 +231,7 @@ namespace Classes
                     DataRow drS = Select顧客マスタ(dr["紹介者コード"].ToString());
                     if (drS != null)
                     {
-                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drS["顧客名"].ToString(), 0, 0));
+                        paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drS["顧客名"].ToString()));
                     }
                     else
                     {
@@ -240,30 +240,30 @@ namespace Classes
                         DataRow drW = Select顧客マスタFromWEB(dr["紹介者コード"].ToString());
                         if (drW != null)
                         {
-                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drW["顧客名"].ToString(), 0, 0));
+                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), drW["顧客名"].ToString()));
                         }
                         else
                         {
                             // A code found in neither master still has its 紹介者コード stored as given.
                             // Only 紹介者 gets the DbNullChk("") value.
-                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), Utility.DbNullChk(""), 0, 0));
+                            paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), Utility.DbNullChk("")));
                         }
                     }
                 }
                 else
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), Utility.DbNullChk(""), 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("紹介者", SqlDbType.VarChar), Utility.DbNullChk("")));
                 }
 
                 // An empty 携帯送信区分 from the web defaults to "1". Any non-empty value is copied
                 // through unchanged.
                 if (dr["携帯送信区分"].ToString() == "")
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯送信区分", SqlDbType.VarChar), "1", 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯送信区分", SqlDbType.VarChar), "1"));
                 }
                 else
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯送信区分", SqlDbType.VarChar), dr["携帯送信区分"].ToString(), 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("携帯送信区分", SqlDbType.VarChar), dr["携帯送信区分"].ToString()));
                 }
 
                
@@ -271,11 +271,11 @@ namespace Classes
                 // is bound as DbNullChk(""), even when the web row holds an ID.
                 if (GetHensuData(H_YOYAKU_KIND) != "")
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk(dr["予約者ID"].ToString()), 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk(dr["予約者ID"].ToString())));
                 }
                 else
                 {
-                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk(""), 0, 0));
+                    paramList.Add(Utility.SqlParameterCreate(new SqlParameter("予約者ID", SqlDbType.Char), Utility.DbNullChk("")));
                 }
 
                 // The VALUES list below is positional. Every column here must keep the same place
