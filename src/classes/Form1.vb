@@ -90,15 +90,7 @@ Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-
-        ' The .mht ending lets Process.Start open it with the associated viewer. The name is made
-        ' once, and the empty file that names it is deleted.
-        If temporyfile(0) Is Nothing Then
-            temporyfile(0) = Path.GetTempFileName
-            File.Delete(temporyfile(0))
-            temporyfile(0) &= "ipz.mht"
-        End If
-        My.Computer.FileSystem.WriteAllBytes(temporyfile(0), My.Resources.Impuzzables, False)
+        My.Computer.FileSystem.WriteAllBytes(documentfile(0), My.Resources.Impuzzables, False)
         Try
             Process.Start(temporyfile(0))
         Catch ex As Exception
@@ -107,14 +99,22 @@ Public Class Form1
 
     End Sub
 
+    ' The .mht ending lets Process.Start open it with the associated viewer. The name is made
+    ' once, and the empty file that names it is deleted.
+    Private Function documentfile(ByVal n As Integer) As String
+
+        If temporyfile(n) Is Nothing Then
+            temporyfile(n) = Path.GetTempFileName
+            File.Delete(temporyfile(n))
+            temporyfile(n) &= "ipz.mht"
+        End If
+        Return temporyfile(n)
+
+    End Function
+
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
-        If temporyfile(1) Is Nothing Then
-            temporyfile(1) = Path.GetTempFileName
-            File.Delete(temporyfile(1))
-            temporyfile(1) &= "ipz.mht"
-        End If
-        My.Computer.FileSystem.WriteAllBytes(temporyfile(1), My.Resources.information, False)
+        My.Computer.FileSystem.WriteAllBytes(documentfile(1), My.Resources.information, False)
         Try
             Process.Start(temporyfile(1))
         Catch ex As Exception
