@@ -801,7 +801,7 @@ WHERE
 								// to the last three. For example, a maximum of "XXXXXXXX9041"
 								// gives "XXXXXXXX9042". A last part of 999 would produce a
 								// four-digit "1000".
-								予約コード = tbTENPO4.Rows[0]["予約コード"].ToString().Substring(0, 9) + (int.Parse(tbTENPO4.Rows[0]["予約コード"].ToString().Substring(9, 3)) + int.Parse(1.ToString())).ToString("000");
+								予約コード = tbTENPO4.Rows[0]["予約コード"].ToString().Substring(0, 9) + (int.Parse(tbTENPO4.Rows[0]["予約コード"].ToString().Substring(9, 3)) + 1).ToString("000");
 							}
 							else {
 								// With no existing code for that day and range, numbering restarts
@@ -827,7 +827,7 @@ WHERE
 
 							String 予約コード2 = "";
 							if (tbTENPO4.Rows.Count > 0 && tbTENPO4.Rows[0]["予約コード"].ToString() != "") {
-								予約コード2 = tbTENPO4.Rows[0]["予約コード"].ToString().Substring(0, 9) + (int.Parse(tbTENPO4.Rows[0]["予約コード"].ToString().Substring(9, 3)) + int.Parse(1.ToString())).ToString("000");
+								予約コード2 = tbTENPO4.Rows[0]["予約コード"].ToString().Substring(0, 9) + (int.Parse(tbTENPO4.Rows[0]["予約コード"].ToString().Substring(9, 3)) + 1).ToString("000");
 							}
 							else {
 								予約コード2 = tbTENPO.Rows[0]["予約コード"].ToString().Substring(0, 9) + "001";
